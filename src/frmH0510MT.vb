@@ -27,25 +27,25 @@ Partial Public Class frmH0510MT
     Friend WithEvents pnlKey As System.Windows.Forms.Panel
     Friend WithEvents lblSTIME As System.Windows.Forms.Label
     Friend WithEvents lblSDate As System.Windows.Forms.Label
-    Friend WithEvents txtSDate_From As WelvolorTextBox.WelvolorTextBox
-    Friend WithEvents txtSTIME_From As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtSDate_From As NnsTextBox.NnsTextBox
+    Friend WithEvents txtSTIME_From As NnsTextBox.NnsTextBox
     Friend WithEvents cboTenpo As System.Windows.Forms.ComboBox
-    Friend WithEvents txtTenpo As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtTenpo As NnsTextBox.NnsTextBox
     Friend WithEvents lblTenpoNM As System.Windows.Forms.Label
     Friend WithEvents lblTenpoCD As System.Windows.Forms.Label
-    Friend WithEvents txtSTIME_To As WelvolorTextBox.WelvolorTextBox
-    Friend WithEvents txtSDate_To As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtSTIME_To As NnsTextBox.NnsTextBox
+    Friend WithEvents txtSDate_To As NnsTextBox.NnsTextBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents txtTOKUBAI As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtTOKUBAI As NnsTextBox.NnsTextBox
     Friend WithEvents lbl特売CD As System.Windows.Forms.Label
-    Friend WithEvents txtTOKUBAI_NM As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txtTOKUBAI_NM As NnsTextBox.NnsTextBox
     Friend WithEvents cboTOKUBAI As System.Windows.Forms.ComboBox
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents txt値引率 As WelvolorTextBox.WelvolorTextBox
+    Friend WithEvents txt値引率 As NnsTextBox.NnsTextBox
     Friend WithEvents rbn売単価 As System.Windows.Forms.RadioButton
     Friend WithEvents rbn定価 As System.Windows.Forms.RadioButton
     Friend WithEvents CntFP As cntFkeyPanel.cntFkeyPanel
