@@ -67,6 +67,7 @@ Partial Public Class frmH0510MT
             End If
         End If
         With gudtEtc(intMRow + 1)
+            .intBumon = gobjSYOHN.mudtSYOHN(0).mintBUMON
             .intTax = gobjSYOHN.mudtSYOHN(0).mintURITAX
             .decDKIN_SYOHN = gobjSYOHN.mudtSYOHN(0).mdecDKIN
             .decUKIN_SYOHN = gobjSYOHN.mudtSYOHN(0).mdecUKIN
