@@ -4,9 +4,8 @@ Imports System.ComponentModel
 Namespace GrapeCity.Win.MultiRow
 
     ''' <summary>
-    ''' テンプレートの行のセルが左から列になり、行ヘッダーセルは DataGridView の行ヘッダーになる。
-    ''' カレントセルの移動はすべて SetCurrentCellAddressCore を通るので、そこで
-    ''' 入れないセルを断り、CellValidating (取消で移動しない) と CellEnter を起こす。
+    ''' テンプレートの行のセルが列に、行ヘッダーセルが行ヘッダーになる。カレントセルの移動は全て
+    ''' SetCurrentCellAddressCore を通るので、そこで入れないセルを断り CellValidating・CellEnter を起こす。
     ''' </summary>
     Public Class GcMultiRow
         Inherits DataGridView
@@ -39,7 +38,6 @@ Namespace GrapeCity.Win.MultiRow
             AlternatingRowsDefaultCellStyle = New CellStyle With {.mdgv = MyBase.AlternatingRowsDefaultCellStyle}
         End Sub
 
-#Region "テンプレートと列"
         Public Property Template As Template
             Get
                 Return mTemplate
@@ -113,9 +111,7 @@ Namespace GrapeCity.Win.MultiRow
             Next
             MyBase.OnRowsAdded(e)
         End Sub
-#End Region
 
-#Region "行とセル"
         Public Shadows Property RowCount As Integer
             Get
                 Return MyBase.RowCount
@@ -196,9 +192,7 @@ Namespace GrapeCity.Win.MultiRow
             Next
             Throw New ArgumentException("セルがありません: " & strName)
         End Function
-#End Region
 
-#Region "移動と検証"
         ' 入れるセルか (blnTab: TabStop の無いセルも断る)
         Private Function fncCanEnter(r As Integer, c As Integer, blnTab As Boolean) As Boolean
             If r < 0 OrElse r >= MyBase.RowCount OrElse c < 0 OrElse c >= Columns.Count Then Return False
@@ -226,8 +220,8 @@ Namespace GrapeCity.Win.MultiRow
             Dim p As Integer
             Select Case intKind
                 Case 1 : p = fncFind(fncPos(), 1, True)
-                Case 2 : p = fncFind(-1, 1, True)
-                Case Else : p = fncFind(MyBase.RowCount * Columns.Count, -1, True)
+                Case 2 : p = fncFind(-1, 1, False)
+                Case Else : p = fncFind(MyBase.RowCount * Columns.Count, -1, False)
             End Select
             If p >= 0 Then
                 fncGo(p \ Columns.Count, p Mod Columns.Count)
@@ -338,9 +332,14 @@ Namespace GrapeCity.Win.MultiRow
             End If
             Return True
         End Function
-#End Region
 
-#Region "クリックと編集コントロール"
+        ' 入れないセルのクリックは無視する (Mono は断られても選択の色を付けるため)
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+            If hit.Type = DataGridViewHitTestType.Cell AndAlso Not fncCanEnter(hit.RowIndex, hit.ColumnIndex, False) Then Return
+            MyBase.OnMouseDown(e)
+        End Sub
+
         ' チェックボックスは自分では切り替わらない (列が ReadOnly)。入れるカレントセルのときだけ知らせる
         Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)
@@ -366,7 +365,6 @@ Namespace GrapeCity.Win.MultiRow
             MyBase.OnEditingControlShowing(e)
             RaiseEvent EditingControlShowing(Me, New EditingControlShowingEventArgs(e.Control))
         End Sub
-#End Region
 
     End Class
 

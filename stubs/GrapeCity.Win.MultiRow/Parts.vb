@@ -76,6 +76,10 @@ Namespace GrapeCity.Win.MultiRow
         Inherits TextBox
         Implements IDataGridViewEditingControl
 
+        Public Sub New()
+            BorderStyle = BorderStyle.None
+        End Sub
+
         Public Property EditingControlDataGridView As DataGridView Implements IDataGridViewEditingControl.EditingControlDataGridView
         Public Property EditingControlRowIndex As Integer Implements IDataGridViewEditingControl.EditingControlRowIndex
         Public Property EditingControlValueChanged As Boolean Implements IDataGridViewEditingControl.EditingControlValueChanged
