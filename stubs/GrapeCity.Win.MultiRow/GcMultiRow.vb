@@ -14,7 +14,7 @@ Namespace GrapeCity.Win.MultiRow
         Private mintCol() As Integer             ' テンプレートのセル番号 → 列番号 (-1 = 行ヘッダー)
         Private mintCell() As Integer            ' 列番号 → テンプレートのセル番号
         Private mblnValidating As Boolean        ' CellValidating を起こしている間
-        Private mblnNoCheck As Boolean           ' 行数を変えている間は検証しない
+        Private mblnNoCheck As Boolean           ' 行数を変えている間は検証も CellEnter もしない
         Private mblnLeaveNG As Boolean           ' グリッドを出るときの検証が取り消された
         Private mblnStay As Boolean              ' そのためグリッドへ戻る (CellEnter は起こさない)
 
@@ -251,7 +251,7 @@ Namespace GrapeCity.Win.MultiRow
             If blnMove AndAlso columnIndex >= 0 AndAlso Not fncCanEnter(rowIndex, columnIndex, False) Then Return False
             If blnMove AndAlso Not mblnNoCheck AndAlso Not fncValidate() Then Return False
             If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
-            If blnMove AndAlso columnIndex >= 0 Then RaiseEvent CellEnter(Me, New CellEventArgs(rowIndex, Columns(columnIndex).Name))
+            If blnMove AndAlso columnIndex >= 0 AndAlso Not mblnNoCheck Then RaiseEvent CellEnter(Me, New CellEventArgs(rowIndex, Columns(columnIndex).Name))
             Return True
         End Function
 

@@ -322,6 +322,7 @@ Public Class JobTests
                           End Sub)
                    frm.CntFP.cntFkey_Down_Chk(12)
                    Assert.Equal(処理Mode.Free, genmMode)
+                   Assert.Equal("特売番号 : 5 を  配信店舗数 : 2件に登録しました。", Ctl(Of Label)(frm.CntFP, "lblMsg").Text)
                    For Each strTenpo As String In {"1", "2"}
                        Assert.Equal({"冬のセール"}, UI.fncQuery(objCommDB, "SELECT NM FROM TOKNM WHERE CD = 5 AND TENPO = " & strTenpo))
                        '-- 売単価 180 は部門 20（10%）で税込 198、削除行は入らない
