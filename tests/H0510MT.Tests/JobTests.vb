@@ -328,6 +328,12 @@ Public Class JobTests
                        '-- 売単価 180 は部門 20（10%）で税込 198、削除行は入らない
                        Assert.Equal({"4906789012349 180 198"}, UI.fncQuery(objCommDB, "SELECT JAN || ' ' || UKIN || ' ' || UKINS FROM TOKBI WHERE CD = 5 AND TENPO = " & strTenpo))
                    Next
+                   '-- 登録した特売を開き直すと変更で読める
+                   subHeader(frm, "2", "5")
+                   Assert.Equal(処理Mode.変更, genmMode)
+                   Assert.Equal("冬のセール", frm.txtTOKUBAI_NM.Text)
+                   Assert.Equal("4906789012349", fncJAN(frm, 0))
+                   Assert.Equal(180D, CDec(frm.mrsMeisai(0, "NEW_UKIN").Value))
                End Sub)
     End Sub
 
