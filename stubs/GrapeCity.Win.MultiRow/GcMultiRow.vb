@@ -355,12 +355,6 @@ Namespace GrapeCity.Win.MultiRow
             Return Not [ReadOnly] AndAlso e.ColumnIndex = CurrentCellAddress.X AndAlso e.RowIndex = CurrentCellAddress.Y
         End Function
 
-        ' マウスでセルをクリックしたときと同じ動き (テストから呼ぶ): セルへ移り、CellContentClick を起こす
-        Public Sub PerformCellContentClick(rowIndex As Integer, cellName As String)
-            Dim c As Integer = mintCol(fncIndex(cellName))
-            If fncGo(rowIndex, c) Then OnCellContentClick(New DataGridViewCellEventArgs(c, rowIndex))
-        End Sub
-
         Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
             MyBase.OnEditingControlShowing(e)
             RaiseEvent EditingControlShowing(Me, New EditingControlShowingEventArgs(e.Control))

@@ -29,6 +29,12 @@ Public Class JobTests
         End With
     End Sub
 
+    '-- 明細のチェックボックスをマウスで押す（セルへ移ってから押す）
+    Friend Shared Sub subClick(ByVal frm As frmH0510MT, ByVal intRow As Integer, ByVal strCell As String)
+        frm.mrsMeisai.CurrentCellPosition = New CellPosition(intRow, strCell)
+        CallPrivate(frm.mrsMeisai, "OnCellContentClick", New DataGridViewCellEventArgs(frm.mrsMeisai.CurrentCellAddress.X, intRow))
+    End Sub
+
     '-- 一覧で CD の行を選ぶ
     Friend Shared Sub subPick(ByVal f As Form, ByVal ParamArray strCD() As String)
         Dim dgv As DataGridView = Ctl(Of DataGridView)(f, "dgvList")
@@ -283,7 +289,7 @@ Public Class JobTests
                    frm.CntFP.cntFkey_Down_Chk(9)
                    Assert.False(CBool(frm.mrsMeisai(2, "ChkTaisyo").Value))
                    Assert.Equal(0, gudtMeisai(3).intTAISYO)
-                   frm.mrsMeisai.PerformCellContentClick(1, "ChkTaisyo")
+                   subClick(frm, 1, "ChkTaisyo")
                    Assert.Equal(1, gudtMeisai(2).intTAISYO)
                End Sub)
     End Sub
@@ -297,7 +303,7 @@ Public Class JobTests
                    Assert.Equal(1, gudtMeisai(3).intchkDelete)
                    frm.CntFP.cntFkey_Down_Chk(21)
                    Assert.False(CBool(frm.mrsMeisai(1, "chkDelete").Value))
-                   frm.mrsMeisai.PerformCellContentClick(0, "chkDelete")
+                   subClick(frm, 0, "chkDelete")
                    Assert.Equal(1, gudtMeisai(1).intchkDelete)
                    Assert.Equal(0, gudtMeisai(2).intchkDelete)
                End Sub)
@@ -313,7 +319,7 @@ Public Class JobTests
                    subKey(frm, 0, "JAN", "4906789012349")
                    subKey(frm, 0, "NEW_UKIN", "180")
                    subKey(frm, 1, "JAN", "4901234567894")
-                   frm.mrsMeisai.PerformCellContentClick(1, "chkDelete")
+                   subClick(frm, 1, "chkDelete")
                    Answer(Sub(f)
                               Dim clb As CheckedListBox = Ctl(Of CheckedListBox)(f, "clbTenpo")
                               Assert.Equal({0}, clb.CheckedIndices.Cast(Of Integer))
