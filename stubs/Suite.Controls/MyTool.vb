@@ -57,8 +57,13 @@ Namespace common
                 frmCal.ShowInTaskbar = False
                 frmCal.StartPosition = FormStartPosition.CenterParent
                 frmCal.Controls.Add(calDate)
-                btnOK.SetBounds(8, calDate.Bottom + 8, 90, 28)
-                btnCancel.SetBounds(106, calDate.Bottom + 8, 90, 28)
+                ' 選んだ日付も文字で出す（mono の MonthCalendar は日の数字を描かないことがある）
+                Dim lblDate As New Label() With {.Name = "lblDate", .AutoSize = True, .Location = New Point(8, calDate.Bottom + 8)}
+                lblDate.Text = calDate.SelectionStart.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture)
+                AddHandler calDate.DateChanged, Sub() lblDate.Text = calDate.SelectionStart.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture)
+                frmCal.Controls.Add(lblDate)
+                btnOK.SetBounds(8, lblDate.Bottom + 8, 90, 28)
+                btnCancel.SetBounds(106, lblDate.Bottom + 8, 90, 28)
                 frmCal.Controls.Add(btnOK)
                 frmCal.Controls.Add(btnCancel)
                 frmCal.AcceptButton = btnOK
