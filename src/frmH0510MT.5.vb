@@ -394,7 +394,8 @@ Partial Public Class frmH0510MT
     End Sub
 
     Private Sub cboTenpo_DropDownClosed(sender As Object, e As EventArgs) Handles cboTenpo.DropDownClosed
-        cboTenpo.Width -= lblTenpoNM.Width
+        ' Narrowed only while widened by DropDown (Mono may report the close twice).
+        If cboTenpo.Width > lblTenpoNM.Width Then cboTenpo.Width -= lblTenpoNM.Width
 
         txtTOKUBAI.Focus()
     End Sub
@@ -404,11 +405,6 @@ Partial Public Class frmH0510MT
         ' a row index.
         txtTenpo.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("CD").ToString
         lblTenpoNM.Text = gdtbTENPO.Rows(cboTenpo.SelectedIndex).Item("NM").ToString
-        ' Narrow only if at least 20 remains, so a shrink here plus the one on DropDownClosed
-        ' cannot collapse the box.
-        If cboTenpo.Width - lblTenpoNM.Width >= 20 Then
-            cboTenpo.Width -= lblTenpoNM.Width
-        End If
 
         Call fncGetDsp_TOKUBAI()
         Call subMF_Index_Get_TokNM(txtTenpo.Text, Me.cboTOKUBAI)
@@ -420,7 +416,7 @@ Partial Public Class frmH0510MT
     End Sub
 
     Private Sub cboTOKUBAI_DropDownClosed(sender As Object, e As EventArgs) Handles cboTOKUBAI.DropDownClosed
-        cboTOKUBAI.Width -= txtTOKUBAI_NM.Width
+        If cboTOKUBAI.Width > txtTOKUBAI_NM.Width Then cboTOKUBAI.Width -= txtTOKUBAI_NM.Width
 
         txtTOKUBAI.Focus()
     End Sub

@@ -35,6 +35,18 @@ Public Class JobTests
         CallPrivate(frm.mrsMeisai, "OnCellContentClick", New DataGridViewCellEventArgs(frm.mrsMeisai.CurrentCellAddress.X, intRow))
     End Sub
 
+    '-- コンボを開いて選び、閉じる（Mono は閉じたことを 2 度知らせる）。幅は元に戻る
+    Friend Shared Sub subCombo(ByVal frm As frmH0510MT, ByVal cbo As ComboBox, ByVal intIndex As Integer)
+        Dim intWidth As Integer = cbo.Width
+        Dim strCbo As String = cbo.Name
+        CallPrivate(frm, strCbo & "_DropDown", cbo, EventArgs.Empty)
+        cbo.SelectedIndex = intIndex
+        CallPrivate(frm, strCbo & "_SelectionChangeCommitted", cbo, EventArgs.Empty)
+        CallPrivate(frm, strCbo & "_DropDownClosed", cbo, EventArgs.Empty)
+        CallPrivate(frm, strCbo & "_DropDownClosed", cbo, EventArgs.Empty)
+        Assert.Equal(intWidth, cbo.Width)
+    End Sub
+
     '-- 一覧で CD の行を選ぶ
     Friend Shared Sub subPick(ByVal f As Form, ByVal ParamArray strCD() As String)
         Dim dgv As DataGridView = Ctl(Of DataGridView)(f, "dgvList")
@@ -117,11 +129,13 @@ Public Class JobTests
                    CallPrivate(frm, "txtTenpo_KeyDown", frm.txtTenpo, New KeyEventArgs(Keys.Home))
                    Assert.Equal("3", frm.txtTenpo.Text)
                    Assert.Equal("郊外店", frm.lblTenpoNM.Text)
-                   frm.cboTenpo.SelectedIndex = 1
-                   CallPrivate(frm, "cboTenpo_SelectionChangeCommitted", frm.cboTenpo, EventArgs.Empty)
+                   subCombo(frm, frm.cboTenpo, 1)
                    Assert.Equal("2", frm.txtTenpo.Text)
                    Assert.Equal("駅前店", frm.lblTenpoNM.Text)
                    Assert.Equal(0, frm.cboTOKUBAI.Items.Count)
+                   subCombo(frm, frm.cboTenpo, 0)
+                   Assert.Equal("本店", frm.lblTenpoNM.Text)
+                   Assert.Equal(1, frm.cboTOKUBAI.Items.Count)
                End Sub)
     End Sub
 
@@ -137,11 +151,13 @@ Public Class JobTests
                    Answer(Sub(f) subPick(f, "1"))
                    CallPrivate(frm, "txtTOKUBAI_KeyDown", frm.txtTOKUBAI, New KeyEventArgs(Keys.Home))
                    Assert.Equal("1", frm.txtTOKUBAI.Text)
-                   frm.txtTOKUBAI.Text = "7"
-                   frm.cboTOKUBAI.SelectedIndex = 0
-                   CallPrivate(frm, "cboTOKUBAI_SelectionChangeCommitted", frm.cboTOKUBAI, EventArgs.Empty)
-                   Assert.Equal("1", frm.txtTOKUBAI.Text)
-                   Assert.Equal("年末大感謝祭", frm.txtTOKUBAI_NM.Text)
+                   For intI As Integer = 1 To 2
+                       frm.txtTOKUBAI.Text = "7"
+                       frm.txtTOKUBAI_NM.Text = ""
+                       subCombo(frm, frm.cboTOKUBAI, 0)
+                       Assert.Equal("1", frm.txtTOKUBAI.Text)
+                       Assert.Equal("年末大感謝祭", frm.txtTOKUBAI_NM.Text)
+                   Next
                End Sub)
     End Sub
 
