@@ -17,6 +17,7 @@ Namespace GrapeCity.Win.MultiRow
         Private mblnNoCheck As Boolean           ' 行数を変えている間は検証も CellEnter もしない
         Private mblnLeaveNG As Boolean           ' グリッドを出るときの検証が取り消された
         Private mblnStay As Boolean              ' そのためグリッドへ戻る (CellEnter は起こさない)
+        Friend mkeyHandled As Keys               ' 編集コントロールが KeyDown で処理したキー
 
         Public ReadOnly ShortcutKeyManager As New ShortcutKeyManager()
         Public Shadows Property EditMode As EditMode
@@ -331,6 +332,14 @@ Namespace GrapeCity.Win.MultiRow
                 Return MyBase.ProcessCmdKey(msg, keyData)
             End If
             Return True
+        End Function
+
+        ' Mono はキーを編集コントロールへ送ったあとグリッドでも扱う。編集コントロールで処理済みのキーは扱わない
+        Protected Overrides Function ProcessDataGridViewKey(e As KeyEventArgs) As Boolean
+            Dim key As Keys = mkeyHandled
+            mkeyHandled = Keys.None
+            If key <> Keys.None AndAlso key = e.KeyData Then Return True
+            Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
         ' 入れないセルのクリックは無視する (Mono は断られても選択の色を付けるため)

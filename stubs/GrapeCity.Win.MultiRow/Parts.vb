@@ -152,6 +152,13 @@ Namespace GrapeCity.Win.MultiRow
             End If
             MyBase.OnKeyPress(e)
         End Sub
+
+        ' KeyDown で処理されたキーはグリッドに知らせる (Mono はグリッドでも同じキーを扱うため)
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            Dim grid As GcMultiRow = TryCast(EditingControlDataGridView, GcMultiRow)
+            MyBase.OnKeyDown(e)
+            If e.Handled AndAlso grid IsNot Nothing Then grid.mkeyHandled = e.KeyData
+        End Sub
     End Class
 
     ''' <summary>文字を 1 行で描くセル (Mono は行の高さに収まらない字を描かないため自分で描く)。</summary>

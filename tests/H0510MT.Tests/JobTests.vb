@@ -234,9 +234,11 @@ Public Class JobTests
                    frm.mrsMeisai.CurrentCellPosition = New CellPosition(0, "JAN")
                    frm.mrsMeisai.BeginEdit(True)
                    Answer(Sub(f) subPick(f, "4910123456786"))
-                   CallPrivate(frm.mrsMeisai.EditingControl, "OnKeyDown", New KeyEventArgs(Keys.Home))
+                   '-- Home はキーを受けたグリッドへ（Mono はグリッドが編集中の欄へ送り、自分でも扱う）
+                   CallPrivate(frm.mrsMeisai, "WndProc", Message.Create(frm.mrsMeisai.Handle, &H100, New IntPtr(Keys.Home), IntPtr.Zero))
                    Assert.Equal("4910123456786", fncJAN(frm, 0))
                    Assert.Equal("本店限定弁当", frm.mrsMeisai(0, "JAN_NM").Value)
+                   Assert.Equal("NEW_DKIN", frm.mrsMeisai.CurrentCell.Name)
                End Sub)
     End Sub
 
