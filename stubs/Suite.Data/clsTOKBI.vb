@@ -80,7 +80,7 @@ Namespace clsTOKBI
             Return True
         End Function
 
-        ' 特売実行: 指定店舗ごとに削除してからヘッダと明細を登録 (1トランザクション)
+        ' 特売実行: 指定店舗ごとに削除してからヘッダと明細を登録 (1トランザクション)。明細が残らなければ削除だけ
         Public Function Fnc特売実行処理_Go(ByVal intTenpo() As Integer) As Boolean
             Dim strKey As String = " WHERE KAISYA = @p0 AND TENPO = @p1 AND CD = @p2"
             Dim strIns As String = "INSERT INTO TOKBI (KAISYA, TENPO, CD, GYO, JAN, DKIN, UKIN, DKINS, UKINS, M_DKIN, M_UKIN, " &
@@ -108,6 +108,7 @@ Namespace clsTOKBI
                             subExec(trn, strIns, lstPrm.ToArray())
                         End With
                     Next
+                    If intGYO = 0 Then Continue For     '残る明細が無い店舗は削除のみ
                     subExec(trn, "INSERT INTO TOKNM (KAISYA, TENPO, CD, NM, STRDATE, ENDDATE, STRTIME, ENDTIME, TANTO, TNMTNO, PGMID) " &
                             "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10)", mintKaisya, intT, mintCd, mstrNM,
                             udtH.intSTRDATE, udtH.intENDDATE, udtH.intSTRTIME, udtH.intENDTIME, mlngTANTO, mintTNMTNO, mstrPGMID)

@@ -358,6 +358,13 @@ Public Class JobTests
                    Assert.Equal("冬のセール", frm.txtTOKUBAI_NM.Text)
                    Assert.Equal("4906789012349", fncJAN(frm, 0))
                    Assert.Equal(180D, CDec(frm.mrsMeisai(0, "NEW_UKIN").Value))
+                   '-- 全行を削除して登録すると、その店舗の特売は消える
+                   frm.CntFP.cntFkey_Down_Chk(22)
+                   Answer(Sub(f) Click(f, "btnOK"))
+                   frm.CntFP.cntFkey_Down_Chk(12)
+                   Assert.Empty(UI.fncQuery(objCommDB, "SELECT NM FROM TOKNM WHERE CD = 5 AND TENPO = 2"))
+                   Assert.Empty(UI.fncQuery(objCommDB, "SELECT JAN FROM TOKBI WHERE CD = 5 AND TENPO = 2"))
+                   Assert.Equal({"冬のセール"}, UI.fncQuery(objCommDB, "SELECT NM FROM TOKNM WHERE CD = 5 AND TENPO = 1"))
                End Sub)
     End Sub
 
