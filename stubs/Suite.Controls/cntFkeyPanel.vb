@@ -19,10 +19,13 @@ Namespace cntFkeyPanel
         Private lblMsg As New Label()
         Private mintShift As Integer            ' 0: F1-F12 表示中, 12: Shift 表示中
 
-        ' マウス押下をフォーカス移動（入力チェック）より先に知らせるボタン
+        ' マウス押下を先に知らせ、クリックでフォーカスを取らないボタン
         Private Class FkeyButton
             Inherits Button
             Public Event PreMouseDown As EventHandler
+            Public Sub New()
+                SetStyle(ControlStyles.Selectable, False)       'フォーカスは入力中の欄・明細に残す
+            End Sub
             Protected Overrides Sub WndProc(ByRef m As Message)
                 If m.Msg = &H201 AndAlso Me.Enabled Then RaiseEvent PreMouseDown(Me, EventArgs.Empty)   ' WM_LBUTTONDOWN
                 MyBase.WndProc(m)

@@ -47,6 +47,14 @@ Public Class JobTests
         Assert.Equal(intWidth, cbo.Width)
     End Sub
 
+    '-- F キーのボタンをマウスで押して離す（利用者のクリックと同じメッセージ）
+    Friend Shared Sub subMouse(ByVal frm As frmH0510MT, ByVal strButton As String)
+        Dim btn As Control = Ctl(Of Control)(frm.CntFP, strButton)
+        For Each intMsg As Integer In {&H201, &H202}
+            CallPrivate(btn, "WndProc", Message.Create(btn.Handle, intMsg, New IntPtr(If(intMsg = &H201, 1, 0)), New IntPtr(&H50005)))
+        Next
+    End Sub
+
     '-- 一覧で CD の行を選ぶ
     Friend Shared Sub subPick(ByVal f As Form, ByVal ParamArray strCD() As String)
         Dim dgv As DataGridView = Ctl(Of DataGridView)(f, "dgvList")
@@ -377,6 +385,18 @@ Public Class JobTests
                    Assert.Equal(0, frm.mrsMeisai.RowCount)
                    Assert.True(frm.txtTenpo.Enabled)
                    Assert.True(frm.txtTOKUBAI.Enabled)
+                   '-- 正しくない明細があっても、中止のクリックで初期画面に戻り、そのあと登録できる
+                   subHeader(frm, "1", "5", "冬のセール")
+                   AnswerMsg()
+                   subKey(frm, 0, "JAN", "4999999999999")
+                   subMouse(frm, "btnF3")
+                   Assert.Equal(処理Mode.Free, genmMode)
+                   Assert.Equal(0, frm.mrsMeisai.RowCount)
+                   subHeader(frm, "1", "5", "冬のセール")
+                   subKey(frm, 0, "JAN", "4906789012349")
+                   Answer(Sub(f) Click(f, "btnOK"))
+                   frm.CntFP.cntFkey_Down_Chk(12)
+                   Assert.Equal("特売番号 : 5 を  配信店舗数 : 1件に登録しました。", Ctl(Of Label)(frm.CntFP, "lblMsg").Text)
                End Sub)
     End Sub
 
