@@ -85,6 +85,7 @@ Partial Public Class frmH0510MT
                     '2019/09/11 軽減税率 Add Start
                 Case Else
                     strMsg = gstrMsg税区分不正
+                    Return (strMsg)
                     '2019/09/11 軽減税率 Add End
             End Select
         ElseIf gintTaxType = 2 Then

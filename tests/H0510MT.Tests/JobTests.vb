@@ -207,9 +207,10 @@ Public Class JobTests
                End Sub)
     End Sub
 
-    <Fact> Public Sub Job08_明細を入力_未登録と重複と値引限度は止める()
+    <Fact> Public Sub Job08_明細を入力_未登録と重複と値引限度と税区分不正は止める()
         UI.Run(Sub()
-                   Dim frm As frmH0510MT = UI.fncStart()
+                   Dim objCommDB As clsCommDB.mclsCommDB = UI.fncCommDB()
+                   Dim frm As frmH0510MT = UI.fncStart(objCommDB)
                    subHeader(frm, "1", "5", "冬のセール")
                    subKey(frm, 0, "JAN", "4906789012349")
                    Assert.Equal("台所用洗剤", frm.mrsMeisai(0, "JAN_NM").Value)
@@ -224,10 +225,17 @@ Public Class JobTests
                    Assert.Equal("2行目と 1行目の商品コードが同じです", glstMsg(1))
                    Assert.Equal(2, frm.mrsMeisai.RowCount)
                    frm.mrsMeisai.CancelEdit()
+                   '-- 税の方式 1 で課税区分 0・1・2 以外の商品は入らない
+                   UI.fncQuery(objCommDB, "INSERT INTO SYOHN VALUES (1, 0, 4913333333333, '区分3', 20, 3, 100, 110, 200, 220, 250, 0, 0)")
+                   AnswerMsg()
+                   subKey(frm, 1, "JAN", "4913333333333")
+                   Assert.Equal("税区分 不正", glstMsg(2))
+                   Assert.Equal(2, frm.mrsMeisai.RowCount)
+                   frm.mrsMeisai.CancelEdit()
                    '-- 売単価 198 の 40% 引きは限度 30% を超える: いいえで入らない、はいで入る
                    AnswerMsg(DialogResult.No)
                    subKey(frm, 0, "NEW_UKIN", "118")
-                   Assert.Contains("値引限度率", glstMsg(2))
+                   Assert.Contains("値引限度率", glstMsg(3))
                    Assert.Equal(0D, gudtMeisai(1).decUKIN)
                    AnswerMsg(DialogResult.Yes)
                    subKey(frm, 0, "NEW_UKIN", "118")
