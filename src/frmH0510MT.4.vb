@@ -149,7 +149,7 @@ Partial Public Class frmH0510MT
 
         ' Only the first duplicate JAN is named; the others are covered by "等".
         If lngChkJAN.Count > 0 Then
-            strMsg = "既に入力されている" & mXml画面定義.XmlSYOHN & "がありました。 " & lngChkJAN(0).ToString() & "  等。" & vbCrLf & "これらは追加登録されません。" & vbCrLf
+            strMsg = "既に入力されている" & mXml画面定義.XmlSYOHN & "がありました。 " & lngChkJAN(0).ToString() & "  等。" & vbCrLf & "これらは追加登録されません。" & vbCrLf & strMsg
         End If
         If strMsg <> "" Then
             strMsg = strMsg & "  のデータがありました。 確認して下さい。"
@@ -339,8 +339,9 @@ Partial Public Class frmH0510MT
         rd = New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
         ' Encoding.Default reads the file in the system ANSI code page, so any non-ASCII text in
         ' the XML must be saved in that code page.
-        Dim sr As New System.IO.StreamReader(strXmlFullePath, Encoding.Default)
+        Dim sr As System.IO.StreamReader = Nothing
         Try
+            sr = New System.IO.StreamReader(strXmlFullePath, Encoding.Default)
             ' An error here, or in either of the two routines that parse and apply the
             ' definitions, reaches the End below. That stops the whole application, not just this
             ' form.
@@ -349,7 +350,7 @@ Partial Public Class frmH0510MT
             Call subXml_to_項目Data()
             Call sub画面項目セット処理()
         Catch ex As Exception
-            sr.Close()
+            If sr IsNot Nothing Then sr.Close()
 
             '例外が発生したときの処理
             Dim strMsg As String = "運用設定情報の取得エラー" & vbCrLf
