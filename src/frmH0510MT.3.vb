@@ -230,6 +230,7 @@ Partial Public Class frmH0510MT
                     ' 2023/04/18 Revise End
                 End If
 
+                frmSYOHN_SELECT.Dispose()
                 frmSYOHN_SELECT = Nothing
 
 
@@ -271,6 +272,7 @@ Partial Public Class frmH0510MT
                     Call sub画面初期化(True)         '---再読込
                 End If
 
+                frmH0510MT_配信設定.Dispose()
                 frmH0510MT_配信設定 = Nothing
                 CntFP.cntsubFP_Disp(1)
                 subSetFocus_KeyControl()
@@ -549,6 +551,7 @@ Partial Public Class frmH0510MT
         frmH0510MT_配信.ShowDialog()
         ' Any result other than Yes cancels the run and clears the panel message. No data is sent.
         If frmH0510MT_配信.DialogResult <> System.Windows.Forms.DialogResult.Yes Then
+            frmH0510MT_配信.Dispose()
             frmH0510MT_配信 = Nothing
             Me.CntFP.mcntFPstrMsg = ""
             Me.CntFP.cntsubFP_Disp(5)
@@ -558,6 +561,7 @@ Partial Public Class frmH0510MT
         ' The count is kept only for the completion message, and the array is what is sent.
         intTenpo_Max = frmH0510MT_配信.mlstSelTenpo.Count
         intTenpoCD = frmH0510MT_配信.mlstSelTenpo.ToArray()
+        frmH0510MT_配信.Dispose()
         frmH0510MT_配信 = Nothing
 
 

@@ -576,6 +576,7 @@ Partial Public Class frmH0510MT
 
 
                     Call frmShow.ShowDialog()
+                    frmShow.Dispose()
                     Me.Refresh()
 
                     If .mblnOutFlag Then
