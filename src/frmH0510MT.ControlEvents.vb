@@ -184,19 +184,19 @@ Partial Public Class frmH0510MT
     Private Function fncCheck_ItemLength() As Boolean
         Dim msg As String = ""
         Dim intIdx As Integer
-        Dim decKABA As Decimal
-        Dim decBAKA As Decimal
+        Dim decUkinS As Decimal
+        Dim decDkinS As Decimal
 
         ' Scan starts at 1 because index 0 is not a row. Stops and warns at the first row over its
         ' limit.
         For intIdx = 1 To UBound(gudtMeisai, 1)
-            decKABA = 0 : decBAKA = 0
-            Call subGetTaxIncluded(intIdx, decKABA, decBAKA) '-- 税込にする
-            ' fncCheck_DecLength returns True on error, so Not means "fits". Cost and tax-included
-            ' BAKA must fit 7 integer and 2 decimal digits, while UKIN and tax-included KABA must
+            decUkinS = 0 : decDkinS = 0
+            Call subGetTaxIncluded(intIdx, decUkinS, decDkinS) '-- 税込にする
+            ' fncCheck_DecLength returns True on error, so Not means "fits". Cost and decDkinS
+            ' must fit 7 integer and 2 decimal digits, while UKIN and decUkinS must
             ' be at most 9 characters as text.
-            If Not fncCheck_DecLength(gudtMeisai(intIdx).decDKIN, 7, 2) AndAlso Not fncCheck_DecLength(decBAKA, 7, 2) Then
-                If CStr(gudtMeisai(intIdx).decUKIN).Length <= 9 AndAlso CStr(decKABA).Length <= 9 Then
+            If Not fncCheck_DecLength(gudtMeisai(intIdx).decDKIN, 7, 2) AndAlso Not fncCheck_DecLength(decDkinS, 7, 2) Then
+                If CStr(gudtMeisai(intIdx).decUKIN).Length <= 9 AndAlso CStr(decUkinS).Length <= 9 Then
                     Continue For
                 End If
             End If
@@ -547,7 +547,7 @@ Partial Public Class frmH0510MT
     Private Function fncShowMaster(ByRef sender As Object, ByVal blnDoubleClick As Boolean) As Integer
         ' Returns -1 when there is no row, the cell is not JAN, or nothing is chosen. Returns 0
         ' only after a product is written into the cell.
-        Dim lngRet As Int32 = -1
+        Dim intRet As Integer = -1
         Dim intRow As Integer
         Dim frmShow As frmSYOHN_SELECT.mFrmSYOHN_SELECT
 
@@ -564,7 +564,7 @@ Partial Public Class frmH0510MT
             Case "JAN"
                 frmShow = New frmSYOHN_SELECT.mFrmSYOHN_SELECT
                 With frmShow
-                    .CommDB = CType(gobjCommDB, clsCommDB.mclsCommDB)
+                    .CommDB = gobjCommDB
                     .mintInKaisya = gintIni会社
                     .mintInTENPO = fncCheck_CInt(txtTenpo.Text)
                     .mblnMultiSelect = False
@@ -589,7 +589,7 @@ Partial Public Class frmH0510MT
                 End With
         End Select
 
-        Return lngRet
+        Return intRet
     End Function
 
     '----------------------------------------------------/
@@ -620,8 +620,6 @@ Partial Public Class frmH0510MT
         Dim intRow As Integer = mrsMeisai.CurrentRow.Index
         Dim strVal As String = Trim(CStr(e.FormattedValue))
         Dim strErr As String = ""
-        Dim decKABA As Decimal = 0
-        Dim intBAIT As Integer = 0
 
         '最大行数よりマルチロウの行数が多かったら、最大行数を超えた分増やす
         If gudtMeisai.Length <= mrsMeisai.RowCount Then
@@ -664,16 +662,16 @@ Partial Public Class frmH0510MT
                 gudtMeisai(intRow + 1).decDKIN = CDec(Val(strVal))
 
             Case "NEW_UKIN"  '売単価
-                Dim decGenka As Decimal = CDec(mrsMeisai(intRow, "UKIN").Value)
+                Dim decUKin As Decimal = CDec(mrsMeisai(intRow, "UKIN").Value)
                 Dim intNebKabaRit As Integer '値引率 
                 Dim intRitMax As Integer = 100 - gintLimit ' 現金値引率(第8)を設定とする
 
-                If NnsTextBox.NnsTextBox.NnsExitCheckSh AndAlso 0 < decGenka Then
+                If NnsTextBox.NnsTextBox.NnsExitCheckSh AndAlso 0 < decUKin Then
                     ' Rate is measured against the UKIN column, and CType rounds to the nearest
                     ' integer with halves going to even. For example, UKIN 200 and entry 140 gives
-                    ' (60 / 200) * 100 = 30, and 30.5 becomes 30. The 0 < decGenka guard keeps
+                    ' (60 / 200) * 100 = 30, and 30.5 becomes 30. The 0 < decUKin guard keeps
                     ' this from dividing by zero.
-                    intNebKabaRit = CType((decGenka - CDec(Val(strVal))) / decGenka * 100, Integer)
+                    intNebKabaRit = CType((decUKin - CDec(Val(strVal))) / decUKin * 100, Integer)
 
                     '値引限度率を超えた場合
                     If intNebKabaRit > intRitMax Then

@@ -255,7 +255,7 @@ Partial Public Class frmH0510MT
 
             Case F担当
                 mblnChk_Cancel = False     'start 000
-                fnc検索ByMasterGet(-14, Nothing)
+                fnc検索ByMasterGet(-CInt(clsDBMaster.MTNO.TANTO), Nothing)
                 CntFP.cntsubFP_Disp(1)
                 subSetFocus_KeyControl()
 
@@ -417,38 +417,38 @@ Partial Public Class frmH0510MT
     ''' flag is cleared. mblnERR_On stays True unless subTANTO_OK runs.
     ''' </summary>
     Private Sub subTANTO_Get(ByVal blnCheck As Boolean)
-        Dim sngTANTO As Long            ' 取得した項目(担当者CD)を退避
+        Dim lngTANTO As Long            ' 取得した項目(担当者CD)を退避
         Dim blnTantoFlg As Boolean
         Dim strMSG As String
-        Dim lngERR_F As Integer = -14
+        Dim intERR_F As Integer = -CInt(clsDBMaster.MTNO.TANTO)
 
         mblnERR_On = True
         If mblnChk_Cancel = False Then
-            sngTANTO = CntHP.mcntHP_NAME(8)
+            lngTANTO = CntHP.mcntHP_NAME(8)
             gobjTanto.mintKAISYA = gintIni会社
-            gobjTanto.mlngCD = sngTANTO          ' 取得した項目(担当者CD)
+            gobjTanto.mlngCD = lngTANTO          ' 取得した項目(担当者CD)
             blnTantoFlg = gobjTanto.fncTANTO_Check() ' マスターチェック
             If blnTantoFlg = True Then
                 If blnCheck = False Then    '-----パスワードチェックOFF
-                    Call subTANTO_OK(sngTANTO)
+                    Call subTANTO_OK(lngTANTO)
 
                 Else
                     ' A stored password of 0 means none is set, so the staff code is accepted
                     ' without a prompt.
                     If gobjTanto.mintPassWord = 0 Then      '-------まだレコードに 今回追加(0は未設定)
 
-                        Call subTANTO_OK(sngTANTO)
+                        Call subTANTO_OK(lngTANTO)
                     Else
                         gobjPassWord.ShowDialog()
                         If gobjTanto.mintPassWord = gobjPassWord.mintPassWord Then
-                            Call subTANTO_OK(sngTANTO)
+                            Call subTANTO_OK(lngTANTO)
                         Else
                             strMSG = "パスワードが違います。" & mXml画面定義.XmlTANTO & "入力できません"
                             MessageBox.Show(strMSG, "確認", _
                                             MessageBoxButtons.OK, _
                                             MessageBoxIcon.Exclamation)
                             mblnERR_On = True
-                            Call fnc検索ByMasterGet(lngERR_F, Nothing)
+                            Call fnc検索ByMasterGet(intERR_F, Nothing)
                         End If
                     End If
                 End If
@@ -457,7 +457,7 @@ Partial Public Class frmH0510MT
                 CntHP.mcntHP_NAME(9) = mXml画面定義.XmlTANTO & "未登録"
 
                 mblnERR_On = True
-                Call fnc検索ByMasterGet(lngERR_F, Nothing)
+                Call fnc検索ByMasterGet(intERR_F, Nothing)
 
             End If
         End If

@@ -17,10 +17,10 @@ Partial Public Class frmH0510MT
     '-------------------------------------------------------------------------------
 
     Private Function fncToMrsfromHT(ByVal strFileName As String) As Integer
-        Dim L As Boolean
+        Dim blnGetFlg As Boolean
         Dim strMsg As String = ""
         Dim strAry() As String
-        Dim intInvalidCnt As Integer = 0
+        Dim intAddCnt As Integer = 0
         Dim lngChkJAN As New List(Of Long)
 
         '-------------------------------------------------------------------------------
@@ -62,15 +62,15 @@ Partial Public Class frmH0510MT
                         '2回目以降なら
                         lngChkJAN.Add(CLng(strAry(4)))
                     Else
-                        intInvalidCnt += 1
+                        intAddCnt += 1
 
                         ' Rows are written from index 1 because the count is raised before use, so
                         ' slot 0 stays empty. With 21 slots (0 to 20), the 21st kept line finds
                         ' Length 21 <= 21, and both arrays grow to 0 to 41. gudtMeisai and gudtEtc
                         ' share the row index, so they must always grow together.
-                        If gudtMeisai.Length <= intInvalidCnt Then
-                            ReDim Preserve gudtMeisai(intInvalidCnt + 20)
-                            ReDim Preserve gudtEtc(intInvalidCnt + 20)
+                        If gudtMeisai.Length <= intAddCnt Then
+                            ReDim Preserve gudtMeisai(intAddCnt + 20)
+                            ReDim Preserve gudtEtc(intAddCnt + 20)
                         End If
 
                         With gobjSYOHN.mudtSYOHN(0)
@@ -78,16 +78,16 @@ Partial Public Class frmH0510MT
                             .mintTENPO = CInt(strAry(1))
                             .mlngCD = CLng(strAry(4))
                         End With
-                        L = gobjSYOHN.fnc商品_get()
+                        blnGetFlg = gobjSYOHN.fnc商品_get()
                         ' An unknown product, or one with a delete date above zero, is still added
                         ' as a row, but it is flagged with intchkDelete. Only the most recent
                         ' master message is kept in strMsg.
-                        If L = False Or 0 < gobjSYOHN.mudtSYOHN(0).mintDELDATE Then
+                        If blnGetFlg = False Or 0 < gobjSYOHN.mudtSYOHN(0).mintDELDATE Then
                             strMsg = gstrMsg商品未登録
-                            gudtMeisai(intInvalidCnt).intchkDelete = 1
+                            gudtMeisai(intAddCnt).intchkDelete = 1
                         End If
                         '-- 明細に追加
-                        gudtMeisai(intInvalidCnt).lngJAN = gobjSYOHN.mudtSYOHN(0).mlngCD
+                        gudtMeisai(intAddCnt).lngJAN = gobjSYOHN.mudtSYOHN(0).mlngCD
 
                         '税計算の判定。内税で部門に税があれば部門マスタより
                         If gintTaxType = 1 Then
@@ -101,26 +101,26 @@ Partial Public Class frmH0510MT
                                 gobjBumon.mudtBUMON(0).mintKAISYA = gintIni会社
                                 gobjBumon.mudtBUMON(0).mintCD = gobjSYOHN.mudtSYOHN(0).mintBUMON
                                 '部門マスターの読込
-                                L = gobjBumon.fnc部門_get()
-                                If L = True Then
+                                blnGetFlg = gobjBumon.fnc部門_get()
+                                If blnGetFlg = True Then
                                     gobjSYOHN.mudtSYOHN(0).mintURITAX = gobjBumon.mudtBUMON(0).mintURITAX
                                 Else
                                     strMsg = gstrMsg部門未登録
-                                    gudtMeisai(intInvalidCnt).intchkDelete = 1
+                                    gudtMeisai(intAddCnt).intchkDelete = 1
                                 End If
                             End If
                             ' Class 1 takes the DKINS price and every other class takes DKIN. When
                             ' the tax type is not 1, DKINS is used whatever the class.
                             If gobjSYOHN.mudtSYOHN(0).mintURITAX = 1 Then
-                                gudtMeisai(intInvalidCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKINS
+                                gudtMeisai(intAddCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKINS
                             Else
-                                gudtMeisai(intInvalidCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKIN
+                                gudtMeisai(intAddCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKIN
                             End If
                         Else
-                            gudtMeisai(intInvalidCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKINS
+                            gudtMeisai(intAddCnt).decDKIN = gobjSYOHN.mudtSYOHN(0).mdecDKINS
                         End If
 
-                        With gudtEtc(intInvalidCnt)
+                        With gudtEtc(intAddCnt)
                             .strJAN_NM = gobjSYOHN.mudtSYOHN(0).mstrNM
                             .intBumon = gobjSYOHN.mudtSYOHN(0).mintBUMON
                             '消費税計算用
@@ -137,7 +137,7 @@ Partial Public Class frmH0510MT
                     ' Any failure on a line, such as a non-numeric store or JAN field or a short
                     ' line, abandons the whole import and returns -1. Rows already written stay in
                     ' the arrays, and the message below is still shown.
-                    intInvalidCnt = -1
+                    intAddCnt = -1
                     Exit Do
                 End Try
             Loop
@@ -158,7 +158,7 @@ Partial Public Class frmH0510MT
 
         ' Returns the number of rows added, which is also the last filled index. It returns -1 if
         ' reading stopped on an error, and 0 if the file held no new items.
-        Return intInvalidCnt
+        Return intAddCnt
         '-------------------------------------------------------------------------------
 
     End Function

@@ -325,11 +325,9 @@ Partial Public Class frmH0510MT
     ''' values are left as they were.
     ''' </summary>
     Private Sub subGetTaxIncluded(ByVal intIndex As Integer, ByRef decUkinS As Decimal, ByRef decDkinS As Decimal)
-        Dim intCellI As Integer = 0
         Dim intTax As Integer
         Dim intBumon As Integer
 
-        intCellI = 0
         With gudtMeisai(intIndex)
             intTax = gudtEtc(intIndex).intTax
             intBumon = gudtEtc(intIndex).intBumon
