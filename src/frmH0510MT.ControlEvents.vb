@@ -32,22 +32,22 @@ Partial Public Class frmH0510MT
         msg = ""
 
         '-- 入力必須フィールド項目チェック
-        For i = 2 To 8
+        For i = KeyCtrl.店舗 To KeyCtrl.適用時刻_To
             If mctrlKey(i).Text = "" Then
                 Select Case i
-                    Case 2
+                    Case KeyCtrl.店舗
                         msg = mXml画面定義.XmlTENPO & "番号の入力がありません"
-                    Case 3
+                    Case KeyCtrl.特売番号
                         msg = "特売番号の入力がありません"
-                    Case 4
+                    Case KeyCtrl.特売名称
                         msg = "特売名称の入力がありません"
-                    Case 5
+                    Case KeyCtrl.適用日付_From
                         msg = "適用日付 開始の入力がありません"
-                    Case 6
+                    Case KeyCtrl.適用日付_To
                         msg = "適用日付 終了の入力がありません"
-                    Case 7
+                    Case KeyCtrl.適用時刻_From
                         msg = "適用時刻 開始の入力がありません"
-                    Case 8
+                    Case KeyCtrl.適用時刻_To
                         msg = "適用時刻 終了の入力がありません"
                 End Select
 
@@ -66,7 +66,7 @@ Partial Public Class frmH0510MT
         If "未登録" = gdtbTENPO.fncGetNM_MyTable(CType(Me.txtTenpo.Text, Integer)) Then
             msg = mXml画面定義.XmlTENPO & "番号の登録がありません"
             ' Point focus at the store field, index 2 of mctrlKey.
-            i = 2
+            i = KeyCtrl.店舗
         End If
 
         If msg <> "" Then
@@ -86,14 +86,14 @@ Partial Public Class frmH0510MT
     Private Sub subInit_KeyControl(ByVal bln初期化 As Boolean)
         Dim intCnt As Integer
 
-        For intCnt = 2 To 8
+        For intCnt = KeyCtrl.店舗 To KeyCtrl.適用時刻_To
             If gudt項目Data(intCnt).intInit > 0 Or bln初期化 Then
                 ' True while fields are filled in by code, so validation handlers that test
                 ' mblnChk_Cancel stay quiet.
                 mblnChk_Cancel = True
 
                 Select Case intCnt
-                    Case 2
+                    Case KeyCtrl.店舗
                         ' 99999 in gintIni処理店舗 makes the store fall back to gintIni店舗.
                         If gintIni処理店舗 <> 99999 Then
                             mctrlKey(intCnt).Text = gintIni処理店舗.ToString()
@@ -103,7 +103,7 @@ Partial Public Class frmH0510MT
                             lblTenpoNM.Text = gdtbTENPO.fncGetNM_MyTable(gintIni店舗)
                         End If
 
-                    Case 5, 6
+                    Case KeyCtrl.適用日付_From, KeyCtrl.適用日付_To
                         ' A blank setting is treated as "0". "0" shows as "0000/00/00", and any
                         ' other setting shows today's date.
                         If Trim(gudt項目Data(intCnt).strNewSet) = "" Then
@@ -115,7 +115,7 @@ Partial Public Class frmH0510MT
                             mctrlKey(intCnt).Text = Format(Today, "yyyy/MM/dd")
                         End If
 
-                    Case 7, 8
+                    Case KeyCtrl.適用時刻_From, KeyCtrl.適用時刻_To
                         mctrlKey(intCnt).Text = gudt項目Data(intCnt).strNewSet.Trim
                     Case Else
                         mctrlKey(intCnt).Text = gudt項目Data(intCnt).strNewSet
@@ -139,7 +139,7 @@ Partial Public Class frmH0510MT
         ' first field with intFocus > 0 wins, otherwise field 3 gets focus.
         mblnChk_Cancel = True
 
-        For intCnt = 2 To 8
+        For intCnt = KeyCtrl.店舗 To KeyCtrl.適用時刻_To
             If gudt項目Data(intCnt).intFocus > 0 Then
                 mctrlKey(intCnt).Focus()
                 mblnChk_Cancel = False
@@ -148,7 +148,7 @@ Partial Public Class frmH0510MT
         Next
 
         '-- デフォルトフォーカス
-        mctrlKey(3).Focus()
+        mctrlKey(KeyCtrl.特売番号).Focus()
         mblnChk_Cancel = False
     End Sub
 
@@ -510,7 +510,7 @@ Partial Public Class frmH0510MT
         ' F5 is disabled as soon as the grid holds more than one row, meaning at least one entered
         ' line.
         If mrsMeisai.RowCount > 1 Then
-            mblnFkeyUse(5) = False
+            mblnFkeyUse(F取込HT) = False
             Call subFkey_Function()
         End If
 

@@ -56,17 +56,17 @@ Partial Public Class frmH0510MT
             End With
             txt値引率.Text = "0.00"
 
-            mblnFkeyUse(1) = True               'CLOSE
-            mblnFkeyUse(3) = True               '初期化
-            mblnFkeyUse(5) = False               '検索
-            mblnFkeyUse(7) = False               '選択
+            mblnFkeyUse(F終了) = True               'CLOSE
+            mblnFkeyUse(F中止) = True               '初期化
+            mblnFkeyUse(F取込HT) = False               '検索
+            mblnFkeyUse(F商品選択) = False               '選択
             mblnFkeyUse(6) = False              'false   'start 000 30/12/2019
             mblnFkeyUse(F検索) = False              '検索
             mblnFkeyUse(F実行) = False              '実行
             mblnFkeyUse(F担当) = True              '担当
             ' The settings key is unavailable in ASP mode.
             mblnFkeyUse(F設定) = Not mblnModeASP              '設定
-            mblnFkeyUse(9) = False              '全対象
+            mblnFkeyUse(F対象) = False              '全対象
             mblnFkeyUse(F対外) = False              '全対外
             mblnFkeyUse(F削消) = False              '削消
             mblnFkeyUse(F削除) = False              '全削除
@@ -157,7 +157,7 @@ Partial Public Class frmH0510MT
         Else
             ' For keys 1, 3, 6, 10 and 13, exit checking is turned off on press, so the current
             ' field's validation does not block them. When e is False, checking is turned back on.
-            If intI = 1 Or intI = 3 Or intI = 13 Or intI = 6 Or intI = 10 Then
+            If intI = F終了 Or intI = F中止 Or intI = F担当 Or intI = 6 Or intI = F対外 Then
                 NnsTextBox.NnsTextBox.NnsExitCheckSh = False '2017/10/13
                 mblnChk_Cancel = True     'end 000
             End If
@@ -168,10 +168,10 @@ Partial Public Class frmH0510MT
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
 
         Select Case e
-            Case 1                  'Close（画面BackColor色部分をクリック）
+            Case F終了                 'Close（画面BackColor色部分をクリック）
                 Me.Close()
 
-            Case 3                  '初期化
+            Case F中止                 '初期化
                 Call sub画面初期化(False)
                 Me.CntFP.mcntFPstrMsg = ""      '----FKeyPanelのmessageクリア
                 Me.CntFP.cntsubFP_Disp(5)       '----FKeyPanel表示
@@ -179,10 +179,10 @@ Partial Public Class frmH0510MT
                 subSetFocus_KeyControl()
 
 
-            Case 5                  '---検索
+            Case F取込HT                 '---検索
                 subReadHTdata()
 
-            Case 7                  '----条件選択ボタン表示
+            Case F商品選択                 '----条件選択ボタン表示
                 Dim frmSYOHN_SELECT As New frmSYOHN_SELECT.mFrmSYOHN_SELECT
                 With frmSYOHN_SELECT
                     .CommDB = gobjCommDB
@@ -277,10 +277,10 @@ Partial Public Class frmH0510MT
                 CntFP.cntsubFP_Disp(1)
                 subSetFocus_KeyControl()
 
-            Case 9
+            Case F対象
                 Sub全対象()
 
-            Case 10
+            Case F対外
                 Sub全対象外()
 
             Case F削消
@@ -303,13 +303,13 @@ Partial Public Class frmH0510MT
         Dim Serializer As New System.Xml.Serialization.XmlSerializer(GetType(XmlData))
 
         '********************************************************
-        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(2))
-        mXml画面定義.Xml特売番号 = fncMake1Line(gudt項目Data(3))
-        mXml画面定義.Xml特売名称 = fncMake1Line(gudt項目Data(4))
-        mXml画面定義.Xml適用日付_From = fncMake1Line(gudt項目Data(5))
-        mXml画面定義.Xml適用日付_To = fncMake1Line(gudt項目Data(6))
-        mXml画面定義.Xml適用時刻_From = fncMake1Line(gudt項目Data(7))
-        mXml画面定義.Xml適用時刻_To = fncMake1Line(gudt項目Data(8))
+        mXml画面定義.Xml店舗 = fncMake1Line(gudt項目Data(KeyCtrl.店舗))
+        mXml画面定義.Xml特売番号 = fncMake1Line(gudt項目Data(KeyCtrl.特売番号))
+        mXml画面定義.Xml特売名称 = fncMake1Line(gudt項目Data(KeyCtrl.特売名称))
+        mXml画面定義.Xml適用日付_From = fncMake1Line(gudt項目Data(KeyCtrl.適用日付_From))
+        mXml画面定義.Xml適用日付_To = fncMake1Line(gudt項目Data(KeyCtrl.適用日付_To))
+        mXml画面定義.Xml適用時刻_From = fncMake1Line(gudt項目Data(KeyCtrl.適用時刻_From))
+        mXml画面定義.Xml適用時刻_To = fncMake1Line(gudt項目Data(KeyCtrl.適用時刻_To))
         Serializer.Serialize(srWrite, mXml画面定義)
         srWrite.Close()
     End Sub
@@ -365,46 +365,46 @@ Partial Public Class frmH0510MT
 
         ' Every key is first reset to the base state and then enabled per mode. F1 Close stays
         ' disabled in all three modes.
-        mblnFkeyUse(1) = False     ' Fkeyの_ENABLED値 F1Close F2.. False:使用不可能
-        mblnFkeyUse(3) = True    ' Fkeyの_ENABLED値 F3初期化 
+        mblnFkeyUse(F終了) = False     ' Fkeyの_ENABLED値 F1Close F2.. False:使用不可能
+        mblnFkeyUse(F中止) = True    ' Fkeyの_ENABLED値 F3初期化 
         mblnFkeyUse(6) = False
         mblnFkeyUse(6) = False     ' Fkeyの_ENABLED値 F6全て処理
         mblnFkeyUse(F検索) = False               ' Fkeyの_ENABLED値 F11検索
         mblnFkeyUse(F実行) = True     ' Fkeyの_ENABLED値 F12実行
         mblnFkeyUse(F担当) = False     ' Fkeyの_ENABLED値 F13担当
         mblnFkeyUse(F設定) = False  ' Fkeyの_ENABLED値 F17設定
-        mblnFkeyUse(9) = False              '全対象
+        mblnFkeyUse(F対象) = False              '全対象
         mblnFkeyUse(F対外) = False              '全対外
         mblnFkeyUse(F削消) = False              '削消
         mblnFkeyUse(F削除) = False              '全削除
 
         Select Case enmMode
             Case 処理Mode.新規, 処理Mode.Free
-                mblnFkeyUse(5) = True     ' Fkeyの_ENABLED値 F5特売読込
-                mblnFkeyUse(7) = True      ' Fkeyの_ENABLED値 F7条件選択
+                mblnFkeyUse(F取込HT) = True     ' Fkeyの_ENABLED値 F5特売読込
+                mblnFkeyUse(F商品選択) = True      ' Fkeyの_ENABLED値 F7条件選択
                 mblnFkeyUse(6) = True      ' Fkeyの_ENABLED値 F6全て処理  30/12/2019 start 000
                 ' Keys 9 and 10 are offered only when gobjTOKBI.mblnTAISYO_Add is set.
                 If gobjTOKBI.mblnTAISYO_Add Then    '対象対象追加項目ならば
-                    mblnFkeyUse(9) = True
+                    mblnFkeyUse(F対象) = True
                     mblnFkeyUse(F対外) = True
                 End If
                 mblnFkeyUse(F削消) = True
                 mblnFkeyUse(F削除) = True
 
             Case 処理Mode.変更
-                mblnFkeyUse(5) = False     ' Fkeyの_ENABLED値 F5特売読込
-                mblnFkeyUse(7) = True  '  ' Fkeyの_ENABLED値 F7条件選択
+                mblnFkeyUse(F取込HT) = False     ' Fkeyの_ENABLED値 F5特売読込
+                mblnFkeyUse(F商品選択) = True  '  ' Fkeyの_ENABLED値 F7条件選択
                 mblnFkeyUse(6) = True      ' Fkeyの_ENABLED値 F6全て処理  30/12/2019 start 000
                 If gobjTOKBI.mblnTAISYO_Add Then    '対象対象追加項目ならば
-                    mblnFkeyUse(9) = True
+                    mblnFkeyUse(F対象) = True
                     mblnFkeyUse(F対外) = True
                 End If
                 mblnFkeyUse(F削消) = True
                 mblnFkeyUse(F削除) = True
 
             Case 処理Mode.削除
-                mblnFkeyUse(5) = False     ' Fkeyの_ENABLED値 F5特売読込
-                mblnFkeyUse(7) = False     ' Fkeyの_ENABLED値 F7条件選択
+                mblnFkeyUse(F取込HT) = False     ' Fkeyの_ENABLED値 F5特売読込
+                mblnFkeyUse(F商品選択) = False     ' Fkeyの_ENABLED値 F7条件選択
                 mblnFkeyUse(6) = False      ' Fkeyの_ENABLED値 F6全て処理  30/12/2019 start 000
         End Select
 

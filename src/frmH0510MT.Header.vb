@@ -197,13 +197,13 @@ Partial Public Class frmH0510MT
             .txtSTIME_To.Tag = KeyCtrl.適用時刻_To
             ' mctrlKey must already hold at least 9 elements, and mXml画面定義 must be loaded, before
             ' this runs.
-            mctrlKey(2) = .txtTenpo
-            mctrlKey(3) = .txtTOKUBAI
-            mctrlKey(4) = .txtTOKUBAI_NM
-            mctrlKey(5) = .txtSDate_From
-            mctrlKey(6) = .txtSDate_To
-            mctrlKey(7) = .txtSTIME_From
-            mctrlKey(8) = .txtSTIME_To
+            mctrlKey(KeyCtrl.店舗) = .txtTenpo
+            mctrlKey(KeyCtrl.特売番号) = .txtTOKUBAI
+            mctrlKey(KeyCtrl.特売名称) = .txtTOKUBAI_NM
+            mctrlKey(KeyCtrl.適用日付_From) = .txtSDate_From
+            mctrlKey(KeyCtrl.適用日付_To) = .txtSDate_To
+            mctrlKey(KeyCtrl.適用時刻_From) = .txtSTIME_From
+            mctrlKey(KeyCtrl.適用時刻_To) = .txtSTIME_To
         End With
 
 
@@ -218,25 +218,25 @@ Partial Public Class frmH0510MT
         With CntFP
             .mcntFP_Init()
             .mcntFPintF_FUNC(0) = True
-            .mcntFPintF_FUNC(1) = True
-            .mcntFPstrL_NAME(1) = "F1"
-            .mcntFPstrB_NAME(1) = "終了"
-            .mcntFPcolBColor(1) = System.Drawing.Color.LightCoral
-            .mcntFPcolFColor(1) = System.Drawing.Color.Black
+            .mcntFPintF_FUNC(F終了) = True
+            .mcntFPstrL_NAME(F終了) = "F1"
+            .mcntFPstrB_NAME(F終了) = "終了"
+            .mcntFPcolBColor(F終了) = System.Drawing.Color.LightCoral
+            .mcntFPcolFColor(F終了) = System.Drawing.Color.Black
             '----------------------------
-            .mcntFPintF_FUNC(3) = False
-            .mcntFPstrL_NAME(3) = "F3"
-            .mcntFPstrB_NAME(3) = "中止"
-            .mcntFPcolBColor(3) = System.Drawing.Color.LightPink
-            .mcntFPcolFColor(3) = System.Drawing.Color.Red
+            .mcntFPintF_FUNC(F中止) = False
+            .mcntFPstrL_NAME(F中止) = "F3"
+            .mcntFPstrB_NAME(F中止) = "中止"
+            .mcntFPcolBColor(F中止) = System.Drawing.Color.LightPink
+            .mcntFPcolFColor(F中止) = System.Drawing.Color.Red
             '----------------------------
             '---------------------------------------------------------------
             '修正---ハンディー連動の為取込ボタンを表示---------------------------------------------
-            .mcntFPintF_FUNC(5) = False
-            .mcntFPstrL_NAME(5) = "F5"                              'ファンクションキーのラベル
-            .mcntFPstrB_NAME(5) = "HT取込"                               'ファンクションキーの名称
-            .mcntFPcolBColor(5) = gcolBフリー
-            .mcntFPcolFColor(5) = gcolF取込HT
+            .mcntFPintF_FUNC(F取込HT) = False
+            .mcntFPstrL_NAME(F取込HT) = "F5"                              'ファンクションキーのラベル
+            .mcntFPstrB_NAME(F取込HT) = "HT取込"                               'ファンクションキーの名称
+            .mcntFPcolBColor(F取込HT) = gcolBフリー
+            .mcntFPcolFColor(F取込HT) = gcolF取込HT
             '-----------------------------------------------------------
             '-----------------------------------------------------------
             .mcntFPintF_FUNC(6) = False
@@ -246,17 +246,17 @@ Partial Public Class frmH0510MT
             .mcntFPcolFColor(6) = gcolF印字
             '-----------------------------------------------------------
             '-----------------------------------------------------------
-            .mcntFPintF_FUNC(7) = False
-            .mcntFPstrL_NAME(7) = "F7"
-            .mcntFPstrB_NAME(7) = mXml画面定義.XmlSYOHN
-            .mcntFPcolBColor(7) = System.Drawing.Color.LightGray
-            .mcntFPcolFColor(7) = System.Drawing.Color.Black
+            .mcntFPintF_FUNC(F商品選択) = False
+            .mcntFPstrL_NAME(F商品選択) = "F7"
+            .mcntFPstrB_NAME(F商品選択) = mXml画面定義.XmlSYOHN
+            .mcntFPcolBColor(F商品選択) = System.Drawing.Color.LightGray
+            .mcntFPcolFColor(F商品選択) = System.Drawing.Color.Black
             '-----------------------------------------------------------
-            .mcntFPintF_FUNC(9) = False
-            .mcntFPstrL_NAME(9) = "F9"
-            .mcntFPstrB_NAME(9) = "全対象"
-            .mcntFPcolBColor(9) = gcolB変更
-            .mcntFPcolFColor(9) = gcolF変更
+            .mcntFPintF_FUNC(F対象) = False
+            .mcntFPstrL_NAME(F対象) = "F9"
+            .mcntFPstrB_NAME(F対象) = "全対象"
+            .mcntFPcolBColor(F対象) = gcolB変更
+            .mcntFPcolFColor(F対象) = gcolF変更
             '-----------------------------------------------------------
             .mcntFPintF_FUNC(F対外) = False
             .mcntFPstrL_NAME(F対外) = "F10"
@@ -369,19 +369,19 @@ Partial Public Class frmH0510MT
         Dim strArray() As String
 
         strArray = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strArray, 2)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.店舗)
         strArray = Split(mXml画面定義.Xml特売番号, ",")
-        Call sub各項目定義変換処理(strArray, 3)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.特売番号)
         strArray = Split(mXml画面定義.Xml特売名称, ",")
-        Call sub各項目定義変換処理(strArray, 4)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.特売名称)
         strArray = Split(mXml画面定義.Xml適用日付_From, ",")
-        Call sub各項目定義変換処理(strArray, 5)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.適用日付_From)
         strArray = Split(mXml画面定義.Xml適用日付_To, ",")
-        Call sub各項目定義変換処理(strArray, 6)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.適用日付_To)
         strArray = Split(mXml画面定義.Xml適用時刻_From, ",")
-        Call sub各項目定義変換処理(strArray, 7)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.適用時刻_From)
         strArray = Split(mXml画面定義.Xml適用時刻_To, ",")
-        Call sub各項目定義変換処理(strArray, 8)
+        Call sub各項目定義変換処理(strArray, KeyCtrl.適用時刻_To)
 
     End Sub
 
@@ -405,17 +405,17 @@ Partial Public Class frmH0510MT
 
     Private Sub sub画面項目セット処理()
         With Me
-            Call subSet画面項目属性(2, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
-            Call subSet画面項目属性(3, .lbl特売CD, .txtTOKUBAI)
-            Call subSet画面項目属性(4, Nothing, .txtTOKUBAI_NM)
+            Call subSet画面項目属性(KeyCtrl.店舗, .lblTenpoCD, .txtTenpo, .lblTenpoNM)
+            Call subSet画面項目属性(KeyCtrl.特売番号, .lbl特売CD, .txtTOKUBAI)
+            Call subSet画面項目属性(KeyCtrl.特売名称, Nothing, .txtTOKUBAI_NM)
             ' lblSDate is shared by items 5 and 6, and lblSTIME by items 7 and 8. Each call hides
             ' the label first, so the label's final visibility and text follow the To item. For
             ' example, if item 6 has level 0, the date label stays hidden even when item 5 is
             ' shown.
-            Call subSet画面項目属性(5, .lblSDate, .txtSDate_From)
-            Call subSet画面項目属性(6, .lblSDate, .txtSDate_To)
-            Call subSet画面項目属性(7, .lblSTIME, .txtSTIME_From)
-            Call subSet画面項目属性(8, .lblSTIME, .txtSTIME_To)
+            Call subSet画面項目属性(KeyCtrl.適用日付_From, .lblSDate, .txtSDate_From)
+            Call subSet画面項目属性(KeyCtrl.適用日付_To, .lblSDate, .txtSDate_To)
+            Call subSet画面項目属性(KeyCtrl.適用時刻_From, .lblSTIME, .txtSTIME_From)
+            Call subSet画面項目属性(KeyCtrl.適用時刻_To, .lblSTIME, .txtSTIME_To)
         End With
     End Sub
     Private Sub subSet画面項目属性(ByVal intI As Integer, _

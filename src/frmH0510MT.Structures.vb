@@ -99,14 +99,14 @@ Partial Public Class frmH0510MT
 
             ' Dates fall back to today only when item 5 is set to 1; otherwise they keep whatever
             ' they held.
-            If fncCheck_CInt(gudt項目Data(5).strNewSet) = 1 Then
+            If fncCheck_CInt(gudt項目Data(KeyCtrl.適用日付_From).strNewSet) = 1 Then
                 txtSDate_From.Text = Format(Today, "yyyy/MM/dd")
                 txtSDate_To.Text = Format(Today, "yyyy/MM/dd")
             End If
 
             ' The time defaults are applied on every failed lookup, unlike the dates.
-            txtSTIME_From.Text = gudt項目Data(7).strNewSet.Trim
-            txtSTIME_To.Text = gudt項目Data(8).strNewSet.Trim
+            txtSTIME_From.Text = gudt項目Data(KeyCtrl.適用時刻_From).strNewSet.Trim
+            txtSTIME_To.Text = gudt項目Data(KeyCtrl.適用時刻_To).strNewSet.Trim
 
         End If
 

@@ -39,7 +39,7 @@ Public Class frmH0510MT_設定
             .Add("メモ1", GetType(String))
             .Add("メモ2", GetType(String))
         End With
-        For i As Integer = 2 To 8
+        For i As Integer = KeyCtrl.店舗 To KeyCtrl.適用時刻_To
             With gudt項目Data(i)
                 mdtb項目.Rows.Add(.strName, .intLevel, .intInit, .intIndex, .intTabStop, .intFocus, .strNewSet, .strMemo1, .strMemo2)
             End With
@@ -49,8 +49,8 @@ Public Class frmH0510MT_設定
 
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         dgv項目.EndEdit()
-        For i As Integer = 2 To 8
-            Dim row As DataRow = mdtb項目.Rows(i - 2)
+        For i As Integer = KeyCtrl.店舗 To KeyCtrl.適用時刻_To
+            Dim row As DataRow = mdtb項目.Rows(i - KeyCtrl.店舗)
             With gudt項目Data(i)
                 .strName = row(0).ToString
                 .intLevel = CInt(row(1))
